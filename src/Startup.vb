@@ -1,7 +1,8 @@
 ''' <summary>
 ''' The start: takes the live and the test server's addresses from the settings, builds the
 ''' connection strings that the SQL helpers open, loads the language texts, checks the live server,
-''' then opens the two weekly salary summaries in turn; each computes, saves and closes itself.
+''' then opens the two weekly salary summaries in turn, each of which computes, saves and closes
+''' itself, and last rewrites the work-status summary.
 ''' </summary>
 Module 啟動
 
@@ -20,6 +21,7 @@ Module 啟動
         If ConnectTest3(登入人IP1, 10) = False Then Exit Sub
         人員薪資_實際.ShowDialog()
         人員薪資_沖帳.ShowDialog()
+        工作狀態計算()
     End Sub
 
 End Module

@@ -41,10 +41,10 @@ Partial Public Class 人員薪資_實際
             ' it can only follow an existing condition. SQL4 names the employee code alone for
             ' HARIAN GROUP, and department plus name for the others.
             SQL5 = ""
-            SQL4 = "[TALVERIX].dbo.人員資料表.員工代碼"
+            SQL4 = "[MIVETRO-PGS-MSN].dbo.人員資料表.員工代碼"
         Else
-            SQL5 = " AND " & "[TALVERIX].dbo.人員資料表.部門名稱 " & "NOT LIKE 'HARIAN GROUP'"
-            SQL4 = "[TALVERIX].dbo.人員資料表.部門名稱,使用者權限管理表.姓名"
+            SQL5 = " AND " & "[MIVETRO-PGS-MSN].dbo.人員資料表.部門名稱 " & "NOT LIKE 'HARIAN GROUP'"
+            SQL4 = "[MIVETRO-PGS-MSN].dbo.人員資料表.部門名稱,使用者權限管理表.姓名"
         End If
         ' PA25 holds the region's index only for the two queries and is emptied right after them;
         ' further down it holds the year.

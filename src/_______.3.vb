@@ -32,11 +32,11 @@ Partial Public Class 人員薪資_沖帳
         ' query. Any group other than HARIAN GROUP takes the NOT LIKE branch, including an empty
         ' one.
         If Me.群組1_cb.Text = "HARIAN GROUP" Then
-            SQL5 = " AND [HX-PGS-MSN].dbo.人員資料表.部門名稱 LIKE '" & "HARIAN GROUP" & "'"
-            SQL4 = "[HX-PGS-MSN].dbo.人員資料表.員工代碼"
+            SQL5 = " AND [MIVETRO-PGS-MSN].dbo.人員資料表.部門名稱 LIKE '" & "HARIAN GROUP" & "'"
+            SQL4 = "[MIVETRO-PGS-MSN].dbo.人員資料表.員工代碼"
         Else
-            SQL5 = " AND [HX-PGS-MSN].dbo.人員資料表.部門名稱 NOT LIKE '" & "HARIAN GROUP" & "'"
-            SQL4 = "[HX-PGS-MSN].dbo.人員資料表.部門名稱,使用者權限管理表.姓名"
+            SQL5 = " AND [MIVETRO-PGS-MSN].dbo.人員資料表.部門名稱 NOT LIKE '" & "HARIAN GROUP" & "'"
+            SQL4 = "[MIVETRO-PGS-MSN].dbo.人員資料表.部門名稱,使用者權限管理表.姓名"
         End If
         ' The query inputs are set just before the two SQL helpers run. PA25 holds the region
         ' index only for these two calls.
