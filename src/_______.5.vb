@@ -461,13 +461,13 @@ Partial Public Class 人員薪資_沖帳
                         X1 = 時段(5) '下班時間定點
                         Set_時段定點()
                         Me.總清單_dgv.Rows(i).Cells(表頭(15)).Value = X1
-                        Me.總清單_dgv.Rows(i).Cells(表頭(9)).Value = 時段(4) '下班時間 隱藏欄
+                        Me.總清單_dgv.Rows(i).Cells(表頭(9)).Value = 時段(5) '下班時間 隱藏欄
 
                         X1 = 時段(5)
 
                         Set_時段定點_減一小時()
                         Me.總清單_dgv.Rows(i).Cells(表頭(14)).Value = X1
-                        Me.總清單_dgv.Rows(i).Cells(表頭(7)).Value = X1
+                        Me.總清單_dgv.Rows(i).Cells(表頭(8)).Value = X1
 
                     Else
 

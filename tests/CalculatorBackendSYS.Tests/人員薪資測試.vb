@@ -89,6 +89,18 @@ Public Class 工時規則測試
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Five punches over 11 hours with a gap of 90 minutes or more before the last take the first and
+    ''' the last as the day's in and out (人員薪資_沖帳): 07:00 to 19:00 gives 8 + 2 hours, 480 + 160.
+    ''' </summary>
+    <Fact>
+    Public Sub 沖帳五次打卡取第一與最後一次()
+        Using 環境 = 跑(員工("W001", "910", "PRODUCTION", 800) &
+                        員工("H002", "990", "HARIAN GROUP", 480) & 打卡("H002", 今天, "07:00:00", "11:00:00", "12:00:00", "16:00:00", "19:00:00"))
+            環境.驗證彙總("1", 2, 640, 今天)
+        End Using
+    End Sub
+
     ''' <summary>A manual week takes the place of today's punches: 08:00 to 12:00 gives 3 hours, not 8.</summary>
     <Fact>
     Public Sub 手動考勤取代打卡()
@@ -102,15 +114,18 @@ Public Class 工時規則測試
     End Sub
 
     ''' <summary>
-    ''' On Wednesday 2026/12/30 the week runs to Sunday 2027/01/03: of a full manual week only the
-    ''' four December days count, 4 x 8 hours = 3200.
+    ''' On Wednesday 2026/12/30 the week runs to Sunday 2027/01/03, so of a full manual week only the
+    ''' four December days count: Monday 07:00 to 19:00 (8 + 2 hours: 800 + 267) and three days of 8
+    ''' hours (2400).
     ''' </summary>
     <Fact>
     Public Sub 本週落在別月的日子不計()
         Dim 那天 As New Date(2026, 12, 30)
         Dim 時間 = Enumerable.Range(0, 14).Select(Function(i) If(i Mod 2 = 0, "08:00:00", "17:00:00")).ToArray()
+        時間(0) = "07:00:00"
+        時間(1) = "19:00:00"
         Using 環境 = 跑(員工("W001", "910", "PRODUCTION", 800) & 手動("W001", 週一(那天), 時間), 那天)
-            環境.驗證彙總("0", 1, 3200, 那天)
+            環境.驗證彙總("0", 1, 1067 + 2400, 那天)
         End Using
     End Sub
 
