@@ -50,8 +50,12 @@ Public Class 執行環境
     ''' <summary>Runs the program to its end; 日期 pins its clock (faketime) to that day, 10 a.m.</summary>
     Public Sub 執行程式(Optional 日期 As Date? = Nothing)
         Dim 指令 = "-a mono " & Path.Combine(夾, "app", "CalculatorBackendSYS.exe")
-        Dim psi As New ProcessStartInfo("xvfb-run", 指令) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
-        If 日期.HasValue Then psi = New ProcessStartInfo("faketime", "-f ""@" & 日期.Value.ToString("yyyy-MM-dd", CultureInfo.InvariantCulture) & " 10:00:00"" xvfb-run " & 指令) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+        Dim 程式 = "xvfb-run"
+        If 日期.HasValue Then
+            程式 = "faketime"
+            指令 = "-f ""@" & 日期.Value.ToString("yyyy-MM-dd", CultureInfo.InvariantCulture) & " 10:00:00"" xvfb-run " & 指令
+        End If
+        Dim psi As New ProcessStartInfo(程式, 指令) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
         Using p = Process.Start(psi)
             Dim 錯 = p.StandardError.ReadToEndAsync()
             Dim 出 = p.StandardOutput.ReadToEndAsync()
@@ -60,9 +64,13 @@ Public Class 執行環境
         End Using
     End Sub
 
+    Private Shared Function 連線(埠 As Integer) As SqlConnection
+        Return New SqlConnection("Data Source=127.0.0.1," & 埠 & ";Initial Catalog=MIVETRO-PGS-MSN;User ID=test;Password=test;Pooling=false")
+    End Function
+
     Public Function 查詢(埠 As Integer, sql As String) As DataTable
         Dim 表 As New DataTable
-        Using 連 As New SqlConnection("Data Source=127.0.0.1," & 埠 & ";Initial Catalog=MIVETRO-PGS-MSN;User ID=test;Password=test;Pooling=false")
+        Using 連 = 連線(埠)
             Using da As New SqlDataAdapter(sql, 連)
                 da.Fill(表)
             End Using
@@ -71,7 +79,7 @@ Public Class 執行環境
     End Function
 
     Public Sub 執行(埠 As Integer, sql As String)
-        Using 連 As New SqlConnection("Data Source=127.0.0.1," & 埠 & ";Initial Catalog=MIVETRO-PGS-MSN;User ID=test;Password=test;Pooling=false")
+        Using 連 = 連線(埠)
             連.Open()
             Using 令 As New SqlCommand(sql, 連)
                 令.ExecuteNonQuery()
