@@ -9,11 +9,17 @@ Module SQL_連線狀態模組3
     Private ServerIP As String
 
     ''' <summary>
-    ''' Returns True once the worker finishes its attempt. Returns False on timeout, on an empty
-    ''' address, or on an error, which is shown in a message box.
+    ''' Returns True once the worker's attempt opens a connection. Returns False when none is made
+    ''' within the timeout, on an empty address, or on an error, which is shown in a message box.
     ''' </summary>
     Public Function ConnectTest3(varServerIP As String, Optional ByVal varTimeout As Decimal = 1) As Boolean
 
+        ' A worker still blocked on an earlier attempt is left to it; this attempt takes a new one.
+        ' The handler is taken off first so that each call runs the attempt once.
+        If BgWorker3.IsBusy Then
+            BgWorker3 = New BackgroundWorker
+        End If
+        RemoveHandler BgWorker3.DoWork, AddressOf BgWorker3_DoWork
         AddHandler BgWorker3.DoWork, AddressOf BgWorker3_DoWork
 
         If BgWorker3.CancellationPending Then
@@ -69,9 +75,8 @@ Module SQL_連線狀態模組3
         Try
             con3.Open()
             con3.Close()
-        Catch ex As Exception
-        Finally
             bConnect = True
+        Catch ex As Exception
         End Try
 
     End Function

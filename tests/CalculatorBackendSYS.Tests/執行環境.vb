@@ -11,19 +11,25 @@ Public Class 執行環境
     Private ReadOnly 伺服器 As New List(Of Process)
     Public ReadOnly 正式埠 As Integer
     Public ReadOnly 測試埠 As Integer
+    Private ReadOnly 程式夾 As String = Path.Combine(夾, "app")
 
     Public Sub New(資料 As String)
         Directory.CreateDirectory(夾)
         File.WriteAllText(Path.Combine(夾, "fixture.sql"), 資料)
         正式埠 = 啟動伺服器("live", Path.Combine(夾, "fixture.sql"))
         測試埠 = 啟動伺服器("test", "")
-        Dim 程式夾 = Path.Combine(夾, "app")
         Directory.CreateDirectory(程式夾)
         For Each 檔 In Directory.GetFiles(Path.Combine(根, "src", "bin", "Debug", "net48"))
             File.Copy(檔, Path.Combine(程式夾, Path.GetFileName(檔)))
         Next
+        指向("127.0.0.1,14331", 正式埠)
+        指向("127.0.0.1,14332", 測試埠)
+    End Sub
+
+    ''' <summary>Points the program's setting that holds 原 ("host,port") at port 埠 of this machine.</summary>
+    Public Sub 指向(原 As String, 埠 As Integer)
         Dim 設定 = Path.Combine(程式夾, "CalculatorBackendSYS.exe.config")
-        File.WriteAllText(設定, File.ReadAllText(設定).Replace("127.0.0.1,14331", "127.0.0.1," & 正式埠).Replace("127.0.0.1,14332", "127.0.0.1," & 測試埠))
+        File.WriteAllText(設定, File.ReadAllText(設定).Replace(原, "127.0.0.1," & 埠))
     End Sub
 
     Private Shared Function 找根(夾 As String) As String
