@@ -24,8 +24,8 @@ Partial Public Class 人員薪資_實際
         ' VB's And binds tighter than Or, so each test reads (A And B) Or (C And D). And does not
         ' short-circuit, so CInt runs on every test. Empty or non-numeric minute text throws
         ' InvalidCastException.
-        If 時段 = "23" And CInt(分鐘) >= 30 Or 時段 = "00" And CInt(分鐘) < 0 Then
-            ' Times from 23:30 are set to 23:59:59 rather than to an hour of the next day.
+        If 時段 = "23" And CInt(分鐘) >= 30 Or 時段 = "00" And CInt(分鐘) < 30 Then
+            ' Times from 23:30 through 00:29 are set to 23:59:59 rather than to 00:00:00.
             X1 = "23:59:59"
         ElseIf 時段 = "00" And CInt(分鐘) >= 30 Or 時段 = "01" And CInt(分鐘) < 30 Then
             X1 = "01:00:00"

@@ -14,7 +14,7 @@ Partial Public Class 人員薪資_沖帳
         ' The minutes must sit at characters 4-5, as in "HH:mm" or "HH:mm:ss". CInt throws if this
         ' part is empty or not numeric.
         Dim X_Min = Mid(X1, 4, 2)
-        If (X_Hr = "23" And CInt(X_Min) >= 30) Or (X_Hr = "00" And CInt(X_Min) < 0) Then
+        If (X_Hr = "23" And CInt(X_Min) >= 30) Or (X_Hr = "00" And CInt(X_Min) < 30) Then
             X1 = "23:59:59"
         ElseIf (X_Hr = "00" And CInt(X_Min) >= 30) Or (X_Hr = "01" And CInt(X_Min) < 30) Then
             X1 = "01:00:00"

@@ -90,6 +90,19 @@ Public Class 工時規則測試
     End Sub
 
     ''' <summary>
+    ''' An out punch from 00:00 to 00:29 rounds to the day's end, as one from 23:30 does: 16:00 to
+    ''' 00:10 is 16:00 to 23:59:59, 7 hours once less the break, in either form (700 and 420).
+    ''' </summary>
+    <Fact>
+    Public Sub 零時30分前的打卡取當日終了()
+        Using 環境 = 跑(員工("W001", "910", "PRODUCTION", 800) & 打卡("W001", 今天, "16:00:00", "00:10:00") &
+                        員工("H002", "990", "HARIAN GROUP", 480) & 打卡("H002", 今天, "16:00:00", "00:10:00"))
+            環境.驗證彙總("0", 1, 700, 今天)
+            環境.驗證彙總("1", 2, 420, 今天)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Five punches over 11 hours with a gap of 90 minutes or more before the last take the first and
     ''' the last as the day's in and out (人員薪資_沖帳): 07:00 to 19:00 gives 8 + 2 hours, 480 + 160.
     ''' </summary>
