@@ -415,6 +415,8 @@ Partial Public Class 人員薪資_實際
     End Sub
 
     Private Sub 沖帳金額_nud_ValueChanged(sender As Object, e As EventArgs)
+        ' Both rates divide by a box that may still be zero; nothing is set until both are filled.
+        If 總數_nud.Value = 0 Or 平均每天_nud.Value = 0 Then Exit Sub
         休假比例_nud.Value = 沖帳金額_nud.Value / 總數_nud.Value * 100
         休假天數_nud.Value = 可沖天數_nud.Value - 沖帳金額_nud.Value / 平均每天_nud.Value
     End Sub

@@ -11,14 +11,15 @@ Partial Public Class 人員薪資_實際
     Private Sub 考勤調整_bt_Click(sender As Object, e As EventArgs)
 
         ' There is one generator per pair. SSR1 drives 15/16 through SSR6 for 25/26. SSR7 drives
-        ' only 27/28, and only in the bands from 60 up.
+        ' only 27/28, and only in the bands from 60 up. Generators built in the same clock tick
+        ' share a seed, so each after SSR1 is seeded from SSR1.
         Dim SSR1 As New Random
-        Dim SSR2 As New Random
-        Dim SSR3 As New Random
-        Dim SSR4 As New Random
-        Dim SSR5 As New Random
-        Dim SSR6 As New Random
-        Dim SSR7 As New Random
+        Dim SSR2 As New Random(SSR1.Next)
+        Dim SSR3 As New Random(SSR1.Next)
+        Dim SSR4 As New Random(SSR1.Next)
+        Dim SSR5 As New Random(SSR1.Next)
+        Dim SSR6 As New Random(SSR1.Next)
+        Dim SSR7 As New Random(SSR1.Next)
         Dim A As Integer
 
         ' These are hit counters, one per ratio band, and each starts at 0 on every click. Each

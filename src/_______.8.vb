@@ -11,13 +11,15 @@ Partial Public Class 人員薪資_沖帳
     ''' the rest of the grid is left untouched.
     ''' </summary>
     Private Sub 考勤調整_bt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        ' Generators built in the same clock tick share a seed, so each after the first is seeded
+        ' from the first.
         Dim RandomClass As New Random
-        Dim RandomClass1 As New Random
-        Dim RandomClass2 As New Random
-        Dim RandomClass3 As New Random
-        Dim RandomClass4 As New Random
-        Dim RandomClass5 As New Random
-        Dim RandomClass6 As New Random
+        Dim RandomClass1 As New Random(RandomClass.Next)
+        Dim RandomClass2 As New Random(RandomClass.Next)
+        Dim RandomClass3 As New Random(RandomClass.Next)
+        Dim RandomClass4 As New Random(RandomClass.Next)
+        Dim RandomClass5 As New Random(RandomClass.Next)
+        Dim RandomClass6 As New Random(RandomClass.Next)
         Dim RandomNumber As Integer
         Dim k As Integer
         Dim l As Integer
