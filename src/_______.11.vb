@@ -32,27 +32,27 @@ Partial Public Class 人員薪資_實際
         '-----------------------------------------------------------
         w = w + b(15) + b(16)
         星2_bt.Location = New Point(w, 星1_bt.Location.Y)
-        星2_bt.Size = New Size(b(15) + b(16) - 2, 星1_bt.Size.Height)
+        星2_bt.Size = New Size(b(17) + b(18) - 2, 星1_bt.Size.Height)
         '-----------------------------------------------------------
         w = w + b(17) + b(18)
         星3_bt.Location = New Point(w, 星1_bt.Location.Y)
-        星3_bt.Size = New Size(b(15) + b(16) - 2, 星1_bt.Size.Height)
+        星3_bt.Size = New Size(b(19) + b(20) - 2, 星1_bt.Size.Height)
         '-----------------------------------------------------------
         w = w + b(19) + b(20)
         星4_bt.Location = New Point(w, 星1_bt.Location.Y)
-        星4_bt.Size = New Size(b(15) + b(16) - 2, 星1_bt.Size.Height)
+        星4_bt.Size = New Size(b(21) + b(22) - 2, 星1_bt.Size.Height)
         '-----------------------------------------------------------
         w = w + b(21) + b(22)
         星5_bt.Location = New Point(w, 星1_bt.Location.Y)
-        星5_bt.Size = New Size(b(15) + b(16) - 2, 星1_bt.Size.Height)
+        星5_bt.Size = New Size(b(23) + b(24) - 2, 星1_bt.Size.Height)
         '-----------------------------------------------------------
         w = w + b(23) + b(24)
         星6_bt.Location = New Point(w, 星1_bt.Location.Y)
-        星6_bt.Size = New Size(b(15) + b(16) - 2, 星1_bt.Size.Height)
+        星6_bt.Size = New Size(b(25) + b(26) - 2, 星1_bt.Size.Height)
         '-----------------------------------------------------------
         w = w + b(25) + b(26)
         星7_bt.Location = New Point(w, 星1_bt.Location.Y)
-        星7_bt.Size = New Size(b(15) + b(16) - 2, 星1_bt.Size.Height)
+        星7_bt.Size = New Size(b(27) + b(28) - 2, 星1_bt.Size.Height)
     End Sub
     Private Sub 表頭變形2()
         Dim z, i As Integer
@@ -71,34 +71,34 @@ Partial Public Class 人員薪資_實際
         Next
         Dim w As New Integer
         ' This layout starts after columns 0, 1, 4, 13 and 29 to 34, and aligns the boxes over
-        ' columns 35 to 46.
+        ' columns 35 to 48.
         w = 清單1_dgv.Location.X + b(0) + b(1) + b(4) + b(13) + b(29) + b(30) + b(31) + b(32) + b(33) + b(34) + 7
         星1_bt.Location = New Point(w, 星1_bt.Location.Y)
         星1_bt.Size = New Size(b(35) + b(36) - 2, 星1_bt.Size.Height)
         '-----------------------------------------------------------
         w = w + b(35) + b(36)
         星2_bt.Location = New Point(w, 星1_bt.Location.Y)
-        星2_bt.Size = New Size(b(35) + b(36) - 2, 星1_bt.Size.Height)
+        星2_bt.Size = New Size(b(37) + b(38) - 2, 星1_bt.Size.Height)
         '-----------------------------------------------------------
         w = w + b(37) + b(38)
         星3_bt.Location = New Point(w, 星1_bt.Location.Y)
-        星3_bt.Size = New Size(b(35) + b(36) - 2, 星1_bt.Size.Height)
+        星3_bt.Size = New Size(b(39) + b(40) - 2, 星1_bt.Size.Height)
         '-----------------------------------------------------------
         w = w + b(39) + b(40)
         星4_bt.Location = New Point(w, 星1_bt.Location.Y)
-        星4_bt.Size = New Size(b(35) + b(36) - 2, 星1_bt.Size.Height)
+        星4_bt.Size = New Size(b(41) + b(42) - 2, 星1_bt.Size.Height)
         '-----------------------------------------------------------
         w = w + b(41) + b(42)
         星5_bt.Location = New Point(w, 星1_bt.Location.Y)
-        星5_bt.Size = New Size(b(35) + b(36) - 2, 星1_bt.Size.Height)
+        星5_bt.Size = New Size(b(43) + b(44) - 2, 星1_bt.Size.Height)
         '-----------------------------------------------------------
         w = w + b(43) + b(44)
         星6_bt.Location = New Point(w, 星1_bt.Location.Y)
-        星6_bt.Size = New Size(b(35) + b(36) - 2, 星1_bt.Size.Height)
+        星6_bt.Size = New Size(b(45) + b(46) - 2, 星1_bt.Size.Height)
         '-----------------------------------------------------------
         w = w + b(45) + b(46)
         星7_bt.Location = New Point(w, 星1_bt.Location.Y)
-        星7_bt.Size = New Size(b(35) + b(36) - 2, 星1_bt.Size.Height)
+        星7_bt.Size = New Size(b(47) + b(48) - 2, 星1_bt.Size.Height)
     End Sub
     Private Sub Set_虛擬表()
         Dim ds As New DataSet
