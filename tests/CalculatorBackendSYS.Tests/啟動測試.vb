@@ -9,13 +9,13 @@ Public Class 啟動測試
     Public Sub 正式伺服器無法登入時不開啟表單()
         Dim 聽 As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         聽.Start()
-        Dim 拒絕 = Threading.Tasks.Task.Run(Sub()
-                                              Do
-                                                  聽.AcceptTcpClient().Close()
-                                              Loop
-                                          End Sub)
+        Threading.Tasks.Task.Run(Sub()
+                                     Do
+                                         聽.AcceptTcpClient().Close()
+                                     Loop
+                                 End Sub)
         Try
-            Using 環境 As New 執行環境(月曆(今天) & 員工("W001", "910", "PRODUCTION", 800) & 打卡("W001", 今天, "08:00:00", "17:00:00"))
+            Using 環境 As New 執行環境("")
                 環境.指向("127.0.0.1," & 環境.正式埠, CType(聽.LocalEndpoint, Net.IPEndPoint).Port)
                 環境.執行程式()
                 Assert.Equal(0, 環境.查詢(環境.測試埠, "SELECT * FROM 工人薪資彙總報表").Rows.Count)
