@@ -28,6 +28,318 @@ Partial Public Class 人員薪資_沖帳
     '為 Windows Form 設計工具的必要項
     Private components As System.ComponentModel.IContainer
 
+    <System.Diagnostics.DebuggerStepThrough()>
+    Private Sub InitializeComponent()
+        Me.清單1_dgv = New DataGridView()
+        Me.合計_dgv = New DataGridView()
+        Me.總清單_dgv = New DataGridView()
+        Me.虛擬表_dgv = New DataGridView()
+        Me.Panel2 = New Panel()
+        Me.年份2_cb = New ComboBox()
+        Me.Label5 = New Label()
+        Me.月份2_cb = New ComboBox()
+        Me.Label4 = New Label()
+        Me.地區_cb = New ComboBox()
+        Me.級別_cb = New ComboBox()
+        Me.部門_cb = New ComboBox()
+        Me.群組_cb = New ComboBox()
+        Me.群組1_cb = New ComboBox()
+        Me.工人_ch = New CheckBox()
+        Me.群組輸入_ch = New CheckBox()
+        Me.群組選擇_ch = New CheckBox()
+        Me.開始日期_dtp = New DateTimePicker()
+        Me.Label2 = New Label()
+        Me.結束日期_dtp = New DateTimePicker()
+        Me.DA1_bt = New Button()
+        Me.DA2_bt = New Button()
+        Me.DA3_bt = New Button()
+        Me.重新讀取_bt = New Button()
+        Me.設定_bt = New Button()
+        Me.縮放2_bt = New Button()
+        Me.語轉扭_bt = New Button()
+        Me.考勤表_bt = New Button()
+        Me.薪資表_bt = New Button()
+        Me.存檔_bt = New Button()
+        Me.列印_bt = New Button()
+        Me.系統說明_bt = New Button()
+        Me.星1_bt = New TextBox()
+        Me.星2_bt = New TextBox()
+        Me.星3_bt = New TextBox()
+        Me.星4_bt = New TextBox()
+        Me.星5_bt = New TextBox()
+        Me.星6_bt = New TextBox()
+        Me.星7_bt = New TextBox()
+        Me.視窗3_pl = New Panel()
+        Me.Panel4 = New Panel()
+        Me.Label11 = New Label()
+        Me.CanceL3_bt = New Button()
+        Me.Label1 = New Label()
+        Me.總數_nud = New NumericUpDown()
+        Me.Label6 = New Label()
+        Me.平均每天_nud = New NumericUpDown()
+        Me.Label3 = New Label()
+        Me.可沖天數_nud = New NumericUpDown()
+        Me.Label7 = New Label()
+        Me.加班_nud = New NumericUpDown()
+        Me.Label8 = New Label()
+        Me.沖帳金額_nud = New NumericUpDown()
+        Me.Label9 = New Label()
+        Me.休假比例_nud = New NumericUpDown()
+        Me.Label10 = New Label()
+        Me.休假天數_nud = New NumericUpDown()
+        Me.考勤調整_bt = New Button()
+        Me.清除_bt = New Button()
+        Me.虛擬存檔_bt = New Button()
+        Me.SuspendLayout()
+        '
+        '上方兩列：年月、篩選與週次按鈕
+        '
+        Me.Panel2.Location = New Point(0, 0)
+        Me.Panel2.Size = New Size(1400, 70)
+        Me.Panel2.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
+        Me.年份2_cb.Location = New Point(10, 8)
+        Me.年份2_cb.Size = New Size(70, 24)
+        Me.Label5.Location = New Point(82, 11)
+        Me.Label5.Size = New Size(24, 20)
+        Me.Label5.Text = "年"
+        Me.月份2_cb.Location = New Point(108, 8)
+        Me.月份2_cb.Size = New Size(50, 24)
+        Me.月份2_cb.Items.AddRange(New Object() {"01", "02", "03", "04", "05", "06", "07", "08", "09", "10", "11", "12"})
+        Me.Label4.Location = New Point(160, 11)
+        Me.Label4.Size = New Size(24, 20)
+        Me.Label4.Text = "月"
+        Me.地區_cb.Location = New Point(190, 8)
+        Me.地區_cb.Size = New Size(90, 24)
+        Me.級別_cb.Location = New Point(286, 8)
+        Me.級別_cb.Size = New Size(70, 24)
+        Me.部門_cb.Location = New Point(362, 8)
+        Me.部門_cb.Size = New Size(90, 24)
+        Me.群組_cb.Location = New Point(458, 8)
+        Me.群組_cb.Size = New Size(140, 24)
+        Me.群組1_cb.Location = New Point(604, 8)
+        Me.群組1_cb.Size = New Size(140, 24)
+        Me.工人_ch.Location = New Point(752, 8)
+        Me.工人_ch.Size = New Size(80, 24)
+        Me.群組輸入_ch.Location = New Point(836, 8)
+        Me.群組輸入_ch.Size = New Size(100, 24)
+        Me.群組選擇_ch.Location = New Point(940, 8)
+        Me.群組選擇_ch.Size = New Size(100, 24)
+        Me.開始日期_dtp.Location = New Point(10, 40)
+        Me.開始日期_dtp.Size = New Size(130, 24)
+        Me.Label2.Location = New Point(144, 43)
+        Me.Label2.Size = New Size(16, 20)
+        Me.Label2.Text = "~"
+        Me.結束日期_dtp.Location = New Point(162, 40)
+        Me.結束日期_dtp.Size = New Size(130, 24)
+        Me.DA1_bt.Location = New Point(300, 38)
+        Me.DA1_bt.Size = New Size(80, 28)
+        Me.DA2_bt.Location = New Point(384, 38)
+        Me.DA2_bt.Size = New Size(80, 28)
+        Me.DA3_bt.Location = New Point(468, 38)
+        Me.DA3_bt.Size = New Size(80, 28)
+        Me.重新讀取_bt.Location = New Point(552, 38)
+        Me.重新讀取_bt.Size = New Size(80, 28)
+        Me.重新讀取_bt.Text = "重新讀取"
+        Me.設定_bt.Location = New Point(636, 38)
+        Me.設定_bt.Size = New Size(80, 28)
+        Me.設定_bt.Text = "設定"
+        Me.縮放2_bt.Location = New Point(720, 38)
+        Me.縮放2_bt.Size = New Size(80, 28)
+        Me.縮放2_bt.Text = "總清單"
+        Me.語轉扭_bt.Location = New Point(804, 38)
+        Me.語轉扭_bt.Size = New Size(60, 28)
+        Me.語轉扭_bt.Text = "語言"
+        Me.考勤表_bt.Location = New Point(868, 38)
+        Me.考勤表_bt.Size = New Size(80, 28)
+        Me.薪資表_bt.Location = New Point(952, 38)
+        Me.薪資表_bt.Size = New Size(80, 28)
+        Me.存檔_bt.Location = New Point(1036, 38)
+        Me.存檔_bt.Size = New Size(70, 28)
+        Me.存檔_bt.Text = "存檔"
+        Me.列印_bt.Location = New Point(1110, 38)
+        Me.列印_bt.Size = New Size(70, 28)
+        Me.列印_bt.Text = "列印"
+        Me.系統說明_bt.Location = New Point(1184, 38)
+        Me.系統說明_bt.Size = New Size(70, 28)
+        Me.系統說明_bt.Text = "說明"
+        '
+        '星1_bt … 星7_bt：清單1_dgv 上方的七天日期，表頭變形1 依欄寬重排
+        '
+        Me.星1_bt.Location = New Point(300, 76)
+        Me.星1_bt.Size = New Size(90, 24)
+        Me.星1_bt.ReadOnly = True
+        Me.星2_bt.Location = New Point(394, 76)
+        Me.星2_bt.Size = New Size(90, 24)
+        Me.星2_bt.ReadOnly = True
+        Me.星3_bt.Location = New Point(488, 76)
+        Me.星3_bt.Size = New Size(90, 24)
+        Me.星3_bt.ReadOnly = True
+        Me.星4_bt.Location = New Point(582, 76)
+        Me.星4_bt.Size = New Size(90, 24)
+        Me.星4_bt.ReadOnly = True
+        Me.星5_bt.Location = New Point(676, 76)
+        Me.星5_bt.Size = New Size(90, 24)
+        Me.星5_bt.ReadOnly = True
+        Me.星6_bt.Location = New Point(770, 76)
+        Me.星6_bt.Size = New Size(90, 24)
+        Me.星6_bt.ReadOnly = True
+        Me.星7_bt.Location = New Point(864, 76)
+        Me.星7_bt.Size = New Size(90, 24)
+        Me.星7_bt.ReadOnly = True
+        '
+        '清單1_dgv、合計_dgv：週清單與其合計列；總清單_dgv：當月考勤；虛擬表_dgv：手動考勤
+        '
+        Me.清單1_dgv.Location = New Point(10, 104)
+        Me.清單1_dgv.Size = New Size(1380, 560)
+        Me.清單1_dgv.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
+        Me.清單1_dgv.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
+        Me.清單1_dgv.RowHeadersVisible = False
+        Me.合計_dgv.Location = New Point(10, 668)
+        Me.合計_dgv.Size = New Size(1380, 40)
+        Me.合計_dgv.Anchor = AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
+        Me.合計_dgv.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
+        Me.合計_dgv.RowHeadersVisible = False
+        Me.合計_dgv.ScrollBars = ScrollBars.None
+        Me.總清單_dgv.Location = New Point(10, 104)
+        Me.總清單_dgv.Size = New Size(1380, 560)
+        Me.總清單_dgv.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
+        Me.總清單_dgv.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
+        Me.虛擬表_dgv.Location = New Point(10, 712)
+        Me.虛擬表_dgv.Size = New Size(400, 80)
+        Me.虛擬表_dgv.Visible = False
+        '
+        '視窗3_pl：沖帳設定視窗
+        '
+        Me.視窗3_pl.BorderStyle = BorderStyle.FixedSingle
+        Me.視窗3_pl.Location = New Point(500, 200)
+        Me.視窗3_pl.Size = New Size(320, 330)
+        Me.視窗3_pl.Controls.Add(Me.Panel4)
+        Me.視窗3_pl.Controls.Add(Me.Label1)
+        Me.視窗3_pl.Controls.Add(Me.總數_nud)
+        Me.視窗3_pl.Controls.Add(Me.Label6)
+        Me.視窗3_pl.Controls.Add(Me.平均每天_nud)
+        Me.視窗3_pl.Controls.Add(Me.Label3)
+        Me.視窗3_pl.Controls.Add(Me.可沖天數_nud)
+        Me.視窗3_pl.Controls.Add(Me.Label7)
+        Me.視窗3_pl.Controls.Add(Me.加班_nud)
+        Me.視窗3_pl.Controls.Add(Me.Label8)
+        Me.視窗3_pl.Controls.Add(Me.沖帳金額_nud)
+        Me.視窗3_pl.Controls.Add(Me.Label9)
+        Me.視窗3_pl.Controls.Add(Me.休假比例_nud)
+        Me.視窗3_pl.Controls.Add(Me.Label10)
+        Me.視窗3_pl.Controls.Add(Me.休假天數_nud)
+        Me.視窗3_pl.Controls.Add(Me.考勤調整_bt)
+        Me.視窗3_pl.Controls.Add(Me.清除_bt)
+        Me.視窗3_pl.Controls.Add(Me.虛擬存檔_bt)
+        Me.Panel4.Dock = DockStyle.Top
+        Me.Panel4.Size = New Size(320, 30)
+        Me.Panel4.Controls.Add(Me.Label11)
+        Me.Panel4.Controls.Add(Me.CanceL3_bt)
+        Me.Label11.Location = New Point(6, 6)
+        Me.Label11.Size = New Size(240, 20)
+        Me.CanceL3_bt.Location = New Point(286, 2)
+        Me.CanceL3_bt.Size = New Size(28, 26)
+        Me.CanceL3_bt.Text = "X"
+        Me.Label1.Location = New Point(10, 42)
+        Me.Label1.Size = New Size(140, 20)
+        Me.總數_nud.Location = New Point(160, 40)
+        Me.總數_nud.Size = New Size(140, 24)
+        Me.總數_nud.Maximum = 999999999
+        Me.Label6.Location = New Point(10, 72)
+        Me.Label6.Size = New Size(140, 20)
+        Me.Label6.Text = "平均每天"
+        Me.平均每天_nud.Location = New Point(160, 70)
+        Me.平均每天_nud.Size = New Size(140, 24)
+        Me.平均每天_nud.Maximum = 999999999
+        Me.Label3.Location = New Point(10, 102)
+        Me.Label3.Size = New Size(140, 20)
+        Me.Label3.Text = "可沖天數"
+        Me.可沖天數_nud.Location = New Point(160, 100)
+        Me.可沖天數_nud.Size = New Size(140, 24)
+        Me.可沖天數_nud.Maximum = 7
+        Me.Label7.Location = New Point(10, 132)
+        Me.Label7.Size = New Size(140, 20)
+        Me.加班_nud.Location = New Point(160, 130)
+        Me.加班_nud.Size = New Size(140, 24)
+        Me.加班_nud.Minimum = 1
+        Me.加班_nud.Maximum = 3
+        Me.Label8.Location = New Point(10, 162)
+        Me.Label8.Size = New Size(140, 20)
+        Me.沖帳金額_nud.Location = New Point(160, 160)
+        Me.沖帳金額_nud.Size = New Size(140, 24)
+        Me.沖帳金額_nud.Maximum = 999999999
+        Me.Label9.Location = New Point(10, 192)
+        Me.Label9.Size = New Size(140, 20)
+        Me.Label9.Text = "休假比例 %"
+        Me.休假比例_nud.Location = New Point(160, 190)
+        Me.休假比例_nud.Size = New Size(140, 24)
+        Me.休假比例_nud.DecimalPlaces = 2
+        Me.Label10.Location = New Point(10, 222)
+        Me.Label10.Size = New Size(140, 20)
+        Me.Label10.Text = "休假天數"
+        Me.休假天數_nud.Location = New Point(160, 220)
+        Me.休假天數_nud.Size = New Size(140, 24)
+        Me.休假天數_nud.DecimalPlaces = 2
+        Me.休假天數_nud.Minimum = -7
+        Me.休假天數_nud.Maximum = 7
+        Me.考勤調整_bt.Location = New Point(10, 286)
+        Me.考勤調整_bt.Size = New Size(96, 30)
+        Me.考勤調整_bt.Text = "考勤調整"
+        Me.清除_bt.Location = New Point(112, 286)
+        Me.清除_bt.Size = New Size(96, 30)
+        Me.清除_bt.Text = "清除"
+        Me.虛擬存檔_bt.Location = New Point(214, 286)
+        Me.虛擬存檔_bt.Size = New Size(96, 30)
+        Me.虛擬存檔_bt.Text = "虛擬存檔"
+        '
+        '人員薪資_沖帳
+        '
+        Me.AutoScaleMode = AutoScaleMode.Font
+        Me.ClientSize = New Size(1400, 800)
+        Me.Controls.Add(Me.視窗3_pl)
+        Me.Controls.Add(Me.年份2_cb)
+        Me.Controls.Add(Me.Label5)
+        Me.Controls.Add(Me.月份2_cb)
+        Me.Controls.Add(Me.Label4)
+        Me.Controls.Add(Me.地區_cb)
+        Me.Controls.Add(Me.級別_cb)
+        Me.Controls.Add(Me.部門_cb)
+        Me.Controls.Add(Me.群組_cb)
+        Me.Controls.Add(Me.群組1_cb)
+        Me.Controls.Add(Me.工人_ch)
+        Me.Controls.Add(Me.群組輸入_ch)
+        Me.Controls.Add(Me.群組選擇_ch)
+        Me.Controls.Add(Me.開始日期_dtp)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.結束日期_dtp)
+        Me.Controls.Add(Me.DA1_bt)
+        Me.Controls.Add(Me.DA2_bt)
+        Me.Controls.Add(Me.DA3_bt)
+        Me.Controls.Add(Me.重新讀取_bt)
+        Me.Controls.Add(Me.設定_bt)
+        Me.Controls.Add(Me.縮放2_bt)
+        Me.Controls.Add(Me.語轉扭_bt)
+        Me.Controls.Add(Me.考勤表_bt)
+        Me.Controls.Add(Me.薪資表_bt)
+        Me.Controls.Add(Me.存檔_bt)
+        Me.Controls.Add(Me.列印_bt)
+        Me.Controls.Add(Me.系統說明_bt)
+        Me.Controls.Add(Me.星1_bt)
+        Me.Controls.Add(Me.星2_bt)
+        Me.Controls.Add(Me.星3_bt)
+        Me.Controls.Add(Me.星4_bt)
+        Me.Controls.Add(Me.星5_bt)
+        Me.Controls.Add(Me.星6_bt)
+        Me.Controls.Add(Me.星7_bt)
+        Me.Controls.Add(Me.總清單_dgv)
+        Me.Controls.Add(Me.清單1_dgv)
+        Me.Controls.Add(Me.合計_dgv)
+        Me.Controls.Add(Me.虛擬表_dgv)
+        Me.Controls.Add(Me.Panel2)
+        Me.Text = "人員薪資_沖帳"
+        Me.ResumeLayout(False)
+    End Sub
+
     ''' <summary>
     ''' WithEvents lets Handles clauses bind here, and assigning a new control to the field moves
     ''' those handlers to it.
