@@ -9,61 +9,61 @@ Partial Public Class 人員薪資_實際
     ''' "04:00:00".
     ''' </summary>
     Private Sub Set_時段定點_加四小時()
-        Dim XX1, XX2 As String
-        XX1 = Microsoft.VisualBasic.Left(X1, 2)
-        XX2 = Mid(X1, 4, 2)
+        Dim X_Hr, X_Min As String
+        X_Hr = Microsoft.VisualBasic.Left(X1, 2)
+        X_Min = Mid(X1, 4, 2)
         ' If the hour matches no case, X1 is left unchanged. Non-numeric minutes make CInt throw
         ' before any case can match.
         Select Case True
             ' And binds tighter than Or, so each case reads as (hour H and minute >= 30) or (hour
             ' H+1 and minute < 30).
-            Case XX1 = "23" And CInt(XX2) >= 30 Or XX1 = "00" And CInt(XX2) < 30
+            Case X_Hr = "23" And CInt(X_Min) >= 30 Or X_Hr = "00" And CInt(X_Min) < 30
                 X1 = "04:00:00"
-            Case XX1 = "00" And CInt(XX2) >= 30 Or XX1 = "01" And CInt(XX2) < 30
+            Case X_Hr = "00" And CInt(X_Min) >= 30 Or X_Hr = "01" And CInt(X_Min) < 30
                 X1 = "05:00:00"
-            Case XX1 = "01" And CInt(XX2) >= 30 Or XX1 = "02" And CInt(XX2) < 30
+            Case X_Hr = "01" And CInt(X_Min) >= 30 Or X_Hr = "02" And CInt(X_Min) < 30
                 X1 = "06:00:00"
-            Case XX1 = "02" And CInt(XX2) >= 30 Or XX1 = "03" And CInt(XX2) < 30
+            Case X_Hr = "02" And CInt(X_Min) >= 30 Or X_Hr = "03" And CInt(X_Min) < 30
                 X1 = "07:00:00"
-            Case XX1 = "03" And CInt(XX2) >= 30 Or XX1 = "04" And CInt(XX2) < 30
+            Case X_Hr = "03" And CInt(X_Min) >= 30 Or X_Hr = "04" And CInt(X_Min) < 30
                 X1 = "08:00:00"
-            Case XX1 = "04" And CInt(XX2) >= 30 Or XX1 = "05" And CInt(XX2) < 30
+            Case X_Hr = "04" And CInt(X_Min) >= 30 Or X_Hr = "05" And CInt(X_Min) < 30
                 X1 = "09:00:00"
-            Case XX1 = "05" And CInt(XX2) >= 30 Or XX1 = "06" And CInt(XX2) < 30
+            Case X_Hr = "05" And CInt(X_Min) >= 30 Or X_Hr = "06" And CInt(X_Min) < 30
                 X1 = "10:00:00"
-            Case XX1 = "06" And CInt(XX2) >= 30 Or XX1 = "07" And CInt(XX2) < 30
+            Case X_Hr = "06" And CInt(X_Min) >= 30 Or X_Hr = "07" And CInt(X_Min) < 30
                 X1 = "11:00:00"
-            Case XX1 = "07" And CInt(XX2) >= 30 Or XX1 = "08" And CInt(XX2) < 30
+            Case X_Hr = "07" And CInt(X_Min) >= 30 Or X_Hr = "08" And CInt(X_Min) < 30
                 X1 = "12:00:00"
-            Case XX1 = "08" And CInt(XX2) >= 30 Or XX1 = "09" And CInt(XX2) < 30
+            Case X_Hr = "08" And CInt(X_Min) >= 30 Or X_Hr = "09" And CInt(X_Min) < 30
                 X1 = "13:00:00"
-            Case XX1 = "09" And CInt(XX2) >= 30 Or XX1 = "10" And CInt(XX2) < 30
+            Case X_Hr = "09" And CInt(X_Min) >= 30 Or X_Hr = "10" And CInt(X_Min) < 30
                 X1 = "14:00:00"
-            Case XX1 = "10" And CInt(XX2) >= 30 Or XX1 = "11" And CInt(XX2) < 30
+            Case X_Hr = "10" And CInt(X_Min) >= 30 Or X_Hr = "11" And CInt(X_Min) < 30
                 X1 = "15:00:00"
-            Case XX1 = "11" And CInt(XX2) >= 30 Or XX1 = "12" And CInt(XX2) < 30
+            Case X_Hr = "11" And CInt(X_Min) >= 30 Or X_Hr = "12" And CInt(X_Min) < 30
                 X1 = "16:00:00"
-            Case XX1 = "12" And CInt(XX2) >= 30 Or XX1 = "13" And CInt(XX2) < 30
+            Case X_Hr = "12" And CInt(X_Min) >= 30 Or X_Hr = "13" And CInt(X_Min) < 30
                 X1 = "17:00:00"
-            Case XX1 = "13" And CInt(XX2) >= 30 Or XX1 = "14" And CInt(XX2) < 30
+            Case X_Hr = "13" And CInt(X_Min) >= 30 Or X_Hr = "14" And CInt(X_Min) < 30
                 X1 = "18:00:00"
-            Case XX1 = "14" And CInt(XX2) >= 30 Or XX1 = "15" And CInt(XX2) < 30
+            Case X_Hr = "14" And CInt(X_Min) >= 30 Or X_Hr = "15" And CInt(X_Min) < 30
                 X1 = "19:00:00"
-            Case XX1 = "15" And CInt(XX2) >= 30 Or XX1 = "16" And CInt(XX2) < 30
+            Case X_Hr = "15" And CInt(X_Min) >= 30 Or X_Hr = "16" And CInt(X_Min) < 30
                 X1 = "20:00:00"
-            Case XX1 = "16" And CInt(XX2) >= 30 Or XX1 = "17" And CInt(XX2) < 30
+            Case X_Hr = "16" And CInt(X_Min) >= 30 Or X_Hr = "17" And CInt(X_Min) < 30
                 X1 = "21:00:00"
-            Case XX1 = "17" And CInt(XX2) >= 30 Or XX1 = "18" And CInt(XX2) < 30
+            Case X_Hr = "17" And CInt(X_Min) >= 30 Or X_Hr = "18" And CInt(X_Min) < 30
                 X1 = "22:00:00"
-            Case XX1 = "18" And CInt(XX2) >= 30 Or XX1 = "19" And CInt(XX2) < 30
+            Case X_Hr = "18" And CInt(X_Min) >= 30 Or X_Hr = "19" And CInt(X_Min) < 30
                 X1 = "23:00:00"
-            Case XX1 = "19" And CInt(XX2) >= 30 Or XX1 = "20" And CInt(XX2) < 30
+            Case X_Hr = "19" And CInt(X_Min) >= 30 Or X_Hr = "20" And CInt(X_Min) < 30
                 X1 = "00:00:00"
-            Case XX1 = "20" And CInt(XX2) >= 30 Or XX1 = "21" And CInt(XX2) < 30
+            Case X_Hr = "20" And CInt(X_Min) >= 30 Or X_Hr = "21" And CInt(X_Min) < 30
                 X1 = "01:00:00"
-            Case XX1 = "21" And CInt(XX2) >= 30 Or XX1 = "22" And CInt(XX2) < 30
+            Case X_Hr = "21" And CInt(X_Min) >= 30 Or X_Hr = "22" And CInt(X_Min) < 30
                 X1 = "02:00:00"
-            Case XX1 = "22" And CInt(XX2) >= 30 Or XX1 = "23" And CInt(XX2) < 30
+            Case X_Hr = "22" And CInt(X_Min) >= 30 Or X_Hr = "23" And CInt(X_Min) < 30
                 X1 = "03:00:00"
         End Select
     End Sub

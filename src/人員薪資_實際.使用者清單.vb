@@ -17,17 +17,17 @@ Partial Public Class 人員薪資_實際
         Set_總清單()
         Set_虛擬表()
         '==================================================================
-        Dim conn4__ As New DataSet '宣告conn4__
+        Dim 清單1_ds As New DataSet '宣告清單1_ds
         清單1_dgv.DataSource = Nothing
-        conn4__.Clear()
+        清單1_ds.Clear()
         清單1_dgv.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.EnableResizing
         清單1_dgv.ColumnHeadersHeight = 45
         清單1_dgv.AllowUserToAddRows = False '拿掉最底下空白行
         清單1_dgv.RowTemplate.Height = 35 '設定所有資料行高度
 
-        Dim conn41__ As New DataSet '宣告conn41__
+        Dim 合計_ds As New DataSet '宣告合計_ds
         合計_dgv.DataSource = Nothing
-        conn41__.Clear()
+        合計_ds.Clear()
         合計_dgv.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.EnableResizing
         合計_dgv.ColumnHeadersHeight = 45
         合計_dgv.AllowUserToAddRows = False '拿掉最底下空白行
@@ -57,14 +57,14 @@ Partial Public Class 人員薪資_實際
         SQL_人員薪資表1()
         ' da is filled right after each SQL_ call, so each call has to leave da holding its own
         ' query. conn is closed after each fill, before the next call uses it.
-        da.Fill(conn4__)                '物件欄位使用次序
-        '將conn4__物件資料加到清單1_dgv
-        清單1_dgv.DataSource = conn4__.Tables(0)
+        da.Fill(清單1_ds)                '物件欄位使用次序
+        '將清單1_ds物件資料加到清單1_dgv
+        清單1_dgv.DataSource = 清單1_ds.Tables(0)
         conn.Close() '關閉連線
         SQL_人員薪資表2()
-        da.Fill(conn41__)                '物件欄位使用次序
-        '將conn41__物件資料加到合計_dgv
-        合計_dgv.DataSource = conn41__.Tables(0)
+        da.Fill(合計_ds)                '物件欄位使用次序
+        '將合計_ds物件資料加到合計_dgv
+        合計_dgv.DataSource = 合計_ds.Tables(0)
         conn.Close() '關閉連線
 
         PA25 = ""

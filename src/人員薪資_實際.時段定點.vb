@@ -16,62 +16,62 @@ Partial Public Class 人員薪資_實際
     Private Sub Set_時段定點()
 
         '-----------------------------時段定點------------------------------------------
-        Dim 時段 As String = Microsoft.VisualBasic.Left(X1, 2)
+        Dim X_Hr As String = Microsoft.VisualBasic.Left(X1, 2)
         ' X1 must be "HH:mm…" with a two-digit hour and a colon at position 3. A one-digit hour
         ' such as "7:05" matches no branch, and X1 is left unchanged.
-        Dim 分鐘 As String = Microsoft.VisualBasic.Mid(X1, 4, 2)
+        Dim X_Min As String = Microsoft.VisualBasic.Mid(X1, 4, 2)
 
         ' VB's And binds tighter than Or, so each test reads (A And B) Or (C And D). And does not
         ' short-circuit, so CInt runs on every test. Empty or non-numeric minute text throws
         ' InvalidCastException.
-        If 時段 = "23" And CInt(分鐘) >= 30 Or 時段 = "00" And CInt(分鐘) < 30 Then
+        If X_Hr = "23" And CInt(X_Min) >= 30 Or X_Hr = "00" And CInt(X_Min) < 30 Then
             ' Times from 23:30 through 00:29 are set to 23:59:59 rather than to 00:00:00.
             X1 = "23:59:59"
-        ElseIf 時段 = "00" And CInt(分鐘) >= 30 Or 時段 = "01" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "00" And CInt(X_Min) >= 30 Or X_Hr = "01" And CInt(X_Min) < 30 Then
             X1 = "01:00:00"
-        ElseIf 時段 = "01" And CInt(分鐘) >= 30 Or 時段 = "02" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "01" And CInt(X_Min) >= 30 Or X_Hr = "02" And CInt(X_Min) < 30 Then
             X1 = "02:00:00"
-        ElseIf 時段 = "02" And CInt(分鐘) >= 30 Or 時段 = "03" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "02" And CInt(X_Min) >= 30 Or X_Hr = "03" And CInt(X_Min) < 30 Then
             X1 = "03:00:00"
-        ElseIf 時段 = "03" And CInt(分鐘) >= 30 Or 時段 = "04" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "03" And CInt(X_Min) >= 30 Or X_Hr = "04" And CInt(X_Min) < 30 Then
             X1 = "04:00:00"
-        ElseIf 時段 = "04" And CInt(分鐘) >= 30 Or 時段 = "05" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "04" And CInt(X_Min) >= 30 Or X_Hr = "05" And CInt(X_Min) < 30 Then
             X1 = "05:00:00"
-        ElseIf 時段 = "05" And CInt(分鐘) >= 30 Or 時段 = "06" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "05" And CInt(X_Min) >= 30 Or X_Hr = "06" And CInt(X_Min) < 30 Then
             X1 = "06:00:00"
-        ElseIf 時段 = "06" And CInt(分鐘) >= 30 Or 時段 = "07" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "06" And CInt(X_Min) >= 30 Or X_Hr = "07" And CInt(X_Min) < 30 Then
             X1 = "07:00:00"
-        ElseIf 時段 = "07" And CInt(分鐘) >= 30 Or 時段 = "08" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "07" And CInt(X_Min) >= 30 Or X_Hr = "08" And CInt(X_Min) < 30 Then
             X1 = "08:00:00"
-        ElseIf 時段 = "08" And CInt(分鐘) >= 30 Or 時段 = "09" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "08" And CInt(X_Min) >= 30 Or X_Hr = "09" And CInt(X_Min) < 30 Then
             X1 = "09:00:00"
-        ElseIf 時段 = "09" And CInt(分鐘) >= 30 Or 時段 = "10" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "09" And CInt(X_Min) >= 30 Or X_Hr = "10" And CInt(X_Min) < 30 Then
             X1 = "10:00:00"
-        ElseIf 時段 = "10" And CInt(分鐘) >= 30 Or 時段 = "11" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "10" And CInt(X_Min) >= 30 Or X_Hr = "11" And CInt(X_Min) < 30 Then
             X1 = "11:00:00"
-        ElseIf 時段 = "11" And CInt(分鐘) >= 30 Or 時段 = "12" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "11" And CInt(X_Min) >= 30 Or X_Hr = "12" And CInt(X_Min) < 30 Then
             X1 = "12:00:00"
-        ElseIf 時段 = "12" And CInt(分鐘) >= 30 Or 時段 = "13" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "12" And CInt(X_Min) >= 30 Or X_Hr = "13" And CInt(X_Min) < 30 Then
             X1 = "13:00:00"
-        ElseIf 時段 = "13" And CInt(分鐘) >= 30 Or 時段 = "14" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "13" And CInt(X_Min) >= 30 Or X_Hr = "14" And CInt(X_Min) < 30 Then
             X1 = "14:00:00"
-        ElseIf 時段 = "14" And CInt(分鐘) >= 30 Or 時段 = "15" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "14" And CInt(X_Min) >= 30 Or X_Hr = "15" And CInt(X_Min) < 30 Then
             X1 = "15:00:00"
-        ElseIf 時段 = "15" And CInt(分鐘) >= 30 Or 時段 = "16" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "15" And CInt(X_Min) >= 30 Or X_Hr = "16" And CInt(X_Min) < 30 Then
             X1 = "16:00:00"
-        ElseIf 時段 = "16" And CInt(分鐘) >= 30 Or 時段 = "17" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "16" And CInt(X_Min) >= 30 Or X_Hr = "17" And CInt(X_Min) < 30 Then
             X1 = "17:00:00"
-        ElseIf 時段 = "17" And CInt(分鐘) >= 30 Or 時段 = "18" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "17" And CInt(X_Min) >= 30 Or X_Hr = "18" And CInt(X_Min) < 30 Then
             X1 = "18:00:00"
-        ElseIf 時段 = "18" And CInt(分鐘) >= 30 Or 時段 = "19" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "18" And CInt(X_Min) >= 30 Or X_Hr = "19" And CInt(X_Min) < 30 Then
             X1 = "19:00:00"
-        ElseIf 時段 = "19" And CInt(分鐘) >= 30 Or 時段 = "20" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "19" And CInt(X_Min) >= 30 Or X_Hr = "20" And CInt(X_Min) < 30 Then
             X1 = "20:00:00"
-        ElseIf 時段 = "20" And CInt(分鐘) >= 30 Or 時段 = "21" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "20" And CInt(X_Min) >= 30 Or X_Hr = "21" And CInt(X_Min) < 30 Then
             X1 = "21:00:00"
-        ElseIf 時段 = "21" And CInt(分鐘) >= 30 Or 時段 = "22" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "21" And CInt(X_Min) >= 30 Or X_Hr = "22" And CInt(X_Min) < 30 Then
             X1 = "22:00:00"
-        ElseIf 時段 = "22" And CInt(分鐘) >= 30 Or 時段 = "23" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "22" And CInt(X_Min) >= 30 Or X_Hr = "23" And CInt(X_Min) < 30 Then
             X1 = "23:00:00"
         End If
         '-------------------------------------------------------------------------------------
@@ -83,57 +83,57 @@ Partial Public Class 人員薪資_實際
     Private Sub Set_時段定點_減一小時()
 
         '-----------------------------時段定點------------------------------------------
-        Dim 時段 As String = Microsoft.VisualBasic.Left(X1, 2)
-        Dim 分鐘 As String = Microsoft.VisualBasic.Mid(X1, 4, 2)
+        Dim X_Hr As String = Microsoft.VisualBasic.Left(X1, 2)
+        Dim X_Min As String = Microsoft.VisualBasic.Mid(X1, 4, 2)
 
         ' Across midnight the result stays on the clock face: 23:30 to 00:29 becomes 23:00:00.
-        If 時段 = "23" And CInt(分鐘) >= 30 Or 時段 = "00" And CInt(分鐘) < 30 Then
+        If X_Hr = "23" And CInt(X_Min) >= 30 Or X_Hr = "00" And CInt(X_Min) < 30 Then
             X1 = "23:00:00"
-        ElseIf 時段 = "00" And CInt(分鐘) >= 30 Or 時段 = "01" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "00" And CInt(X_Min) >= 30 Or X_Hr = "01" And CInt(X_Min) < 30 Then
             X1 = "00:00:00"
-        ElseIf 時段 = "01" And CInt(分鐘) >= 30 Or 時段 = "02" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "01" And CInt(X_Min) >= 30 Or X_Hr = "02" And CInt(X_Min) < 30 Then
             X1 = "01:00:00"
-        ElseIf 時段 = "02" And CInt(分鐘) >= 30 Or 時段 = "03" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "02" And CInt(X_Min) >= 30 Or X_Hr = "03" And CInt(X_Min) < 30 Then
             X1 = "02:00:00"
-        ElseIf 時段 = "03" And CInt(分鐘) >= 30 Or 時段 = "04" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "03" And CInt(X_Min) >= 30 Or X_Hr = "04" And CInt(X_Min) < 30 Then
             X1 = "03:00:00"
-        ElseIf 時段 = "04" And CInt(分鐘) >= 30 Or 時段 = "05" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "04" And CInt(X_Min) >= 30 Or X_Hr = "05" And CInt(X_Min) < 30 Then
             X1 = "04:00:00"
-        ElseIf 時段 = "05" And CInt(分鐘) >= 30 Or 時段 = "06" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "05" And CInt(X_Min) >= 30 Or X_Hr = "06" And CInt(X_Min) < 30 Then
             X1 = "05:00:00"
-        ElseIf 時段 = "06" And CInt(分鐘) >= 30 Or 時段 = "07" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "06" And CInt(X_Min) >= 30 Or X_Hr = "07" And CInt(X_Min) < 30 Then
             X1 = "06:00:00"
-        ElseIf 時段 = "07" And CInt(分鐘) >= 30 Or 時段 = "08" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "07" And CInt(X_Min) >= 30 Or X_Hr = "08" And CInt(X_Min) < 30 Then
             X1 = "07:00:00"
-        ElseIf 時段 = "08" And CInt(分鐘) >= 30 Or 時段 = "09" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "08" And CInt(X_Min) >= 30 Or X_Hr = "09" And CInt(X_Min) < 30 Then
             X1 = "08:00:00"
-        ElseIf 時段 = "09" And CInt(分鐘) >= 30 Or 時段 = "10" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "09" And CInt(X_Min) >= 30 Or X_Hr = "10" And CInt(X_Min) < 30 Then
             X1 = "09:00:00"
-        ElseIf 時段 = "10" And CInt(分鐘) >= 30 Or 時段 = "11" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "10" And CInt(X_Min) >= 30 Or X_Hr = "11" And CInt(X_Min) < 30 Then
             X1 = "10:00:00"
-        ElseIf 時段 = "11" And CInt(分鐘) >= 30 Or 時段 = "12" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "11" And CInt(X_Min) >= 30 Or X_Hr = "12" And CInt(X_Min) < 30 Then
             X1 = "11:00:00"
-        ElseIf 時段 = "12" And CInt(分鐘) >= 30 Or 時段 = "13" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "12" And CInt(X_Min) >= 30 Or X_Hr = "13" And CInt(X_Min) < 30 Then
             X1 = "12:00:00"
-        ElseIf 時段 = "13" And CInt(分鐘) >= 30 Or 時段 = "14" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "13" And CInt(X_Min) >= 30 Or X_Hr = "14" And CInt(X_Min) < 30 Then
             X1 = "13:00:00"
-        ElseIf 時段 = "14" And CInt(分鐘) >= 30 Or 時段 = "15" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "14" And CInt(X_Min) >= 30 Or X_Hr = "15" And CInt(X_Min) < 30 Then
             X1 = "14:00:00"
-        ElseIf 時段 = "15" And CInt(分鐘) >= 30 Or 時段 = "16" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "15" And CInt(X_Min) >= 30 Or X_Hr = "16" And CInt(X_Min) < 30 Then
             X1 = "15:00:00"
-        ElseIf 時段 = "16" And CInt(分鐘) >= 30 Or 時段 = "17" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "16" And CInt(X_Min) >= 30 Or X_Hr = "17" And CInt(X_Min) < 30 Then
             X1 = "16:00:00"
-        ElseIf 時段 = "17" And CInt(分鐘) >= 30 Or 時段 = "18" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "17" And CInt(X_Min) >= 30 Or X_Hr = "18" And CInt(X_Min) < 30 Then
             X1 = "17:00:00"
-        ElseIf 時段 = "18" And CInt(分鐘) >= 30 Or 時段 = "19" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "18" And CInt(X_Min) >= 30 Or X_Hr = "19" And CInt(X_Min) < 30 Then
             X1 = "18:00:00"
-        ElseIf 時段 = "19" And CInt(分鐘) >= 30 Or 時段 = "20" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "19" And CInt(X_Min) >= 30 Or X_Hr = "20" And CInt(X_Min) < 30 Then
             X1 = "19:00:00"
-        ElseIf 時段 = "20" And CInt(分鐘) >= 30 Or 時段 = "21" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "20" And CInt(X_Min) >= 30 Or X_Hr = "21" And CInt(X_Min) < 30 Then
             X1 = "20:00:00"
-        ElseIf 時段 = "21" And CInt(分鐘) >= 30 Or 時段 = "22" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "21" And CInt(X_Min) >= 30 Or X_Hr = "22" And CInt(X_Min) < 30 Then
             X1 = "21:00:00"
-        ElseIf 時段 = "22" And CInt(分鐘) >= 30 Or 時段 = "23" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "22" And CInt(X_Min) >= 30 Or X_Hr = "23" And CInt(X_Min) < 30 Then
             X1 = "22:00:00"
         End If
         '-------------------------------------------------------------------------------------
@@ -145,57 +145,57 @@ Partial Public Class 人員薪資_實際
     Private Sub Set_時段定點_加一小時()
 
         '-----------------------------時段定點------------------------------------------
-        Dim 時段 As String = Microsoft.VisualBasic.Left(X1, 2)
-        Dim 分鐘 As String = Microsoft.VisualBasic.Mid(X1, 4, 2)
+        Dim X_Hr As String = Microsoft.VisualBasic.Left(X1, 2)
+        Dim X_Min As String = Microsoft.VisualBasic.Mid(X1, 4, 2)
 
         ' 23:30 to 00:29 rounds to midnight and becomes 01:00:00.
-        If 時段 = "23" And CInt(分鐘) >= 30 Or 時段 = "00" And CInt(分鐘) < 30 Then
+        If X_Hr = "23" And CInt(X_Min) >= 30 Or X_Hr = "00" And CInt(X_Min) < 30 Then
             X1 = "01:00:00"
-        ElseIf 時段 = "00" And CInt(分鐘) >= 30 Or 時段 = "01" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "00" And CInt(X_Min) >= 30 Or X_Hr = "01" And CInt(X_Min) < 30 Then
             X1 = "02:00:00"
-        ElseIf 時段 = "01" And CInt(分鐘) >= 30 Or 時段 = "02" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "01" And CInt(X_Min) >= 30 Or X_Hr = "02" And CInt(X_Min) < 30 Then
             X1 = "03:00:00"
-        ElseIf 時段 = "02" And CInt(分鐘) >= 30 Or 時段 = "03" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "02" And CInt(X_Min) >= 30 Or X_Hr = "03" And CInt(X_Min) < 30 Then
             X1 = "04:00:00"
-        ElseIf 時段 = "03" And CInt(分鐘) >= 30 Or 時段 = "04" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "03" And CInt(X_Min) >= 30 Or X_Hr = "04" And CInt(X_Min) < 30 Then
             X1 = "05:00:00"
-        ElseIf 時段 = "04" And CInt(分鐘) >= 30 Or 時段 = "05" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "04" And CInt(X_Min) >= 30 Or X_Hr = "05" And CInt(X_Min) < 30 Then
             X1 = "06:00:00"
-        ElseIf 時段 = "05" And CInt(分鐘) >= 30 Or 時段 = "06" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "05" And CInt(X_Min) >= 30 Or X_Hr = "06" And CInt(X_Min) < 30 Then
             X1 = "07:00:00"
-        ElseIf 時段 = "06" And CInt(分鐘) >= 30 Or 時段 = "07" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "06" And CInt(X_Min) >= 30 Or X_Hr = "07" And CInt(X_Min) < 30 Then
             X1 = "08:00:00"
-        ElseIf 時段 = "07" And CInt(分鐘) >= 30 Or 時段 = "08" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "07" And CInt(X_Min) >= 30 Or X_Hr = "08" And CInt(X_Min) < 30 Then
             X1 = "09:00:00"
-        ElseIf 時段 = "08" And CInt(分鐘) >= 30 Or 時段 = "09" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "08" And CInt(X_Min) >= 30 Or X_Hr = "09" And CInt(X_Min) < 30 Then
             X1 = "10:00:00"
-        ElseIf 時段 = "09" And CInt(分鐘) >= 30 Or 時段 = "10" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "09" And CInt(X_Min) >= 30 Or X_Hr = "10" And CInt(X_Min) < 30 Then
             X1 = "11:00:00"
-        ElseIf 時段 = "10" And CInt(分鐘) >= 30 Or 時段 = "11" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "10" And CInt(X_Min) >= 30 Or X_Hr = "11" And CInt(X_Min) < 30 Then
             X1 = "12:00:00"
-        ElseIf 時段 = "11" And CInt(分鐘) >= 30 Or 時段 = "12" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "11" And CInt(X_Min) >= 30 Or X_Hr = "12" And CInt(X_Min) < 30 Then
             X1 = "13:00:00"
-        ElseIf 時段 = "12" And CInt(分鐘) >= 30 Or 時段 = "13" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "12" And CInt(X_Min) >= 30 Or X_Hr = "13" And CInt(X_Min) < 30 Then
             X1 = "14:00:00"
-        ElseIf 時段 = "13" And CInt(分鐘) >= 30 Or 時段 = "14" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "13" And CInt(X_Min) >= 30 Or X_Hr = "14" And CInt(X_Min) < 30 Then
             X1 = "15:00:00"
-        ElseIf 時段 = "14" And CInt(分鐘) >= 30 Or 時段 = "15" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "14" And CInt(X_Min) >= 30 Or X_Hr = "15" And CInt(X_Min) < 30 Then
             X1 = "16:00:00"
-        ElseIf 時段 = "15" And CInt(分鐘) >= 30 Or 時段 = "16" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "15" And CInt(X_Min) >= 30 Or X_Hr = "16" And CInt(X_Min) < 30 Then
             X1 = "17:00:00"
-        ElseIf 時段 = "16" And CInt(分鐘) >= 30 Or 時段 = "17" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "16" And CInt(X_Min) >= 30 Or X_Hr = "17" And CInt(X_Min) < 30 Then
             X1 = "18:00:00"
-        ElseIf 時段 = "17" And CInt(分鐘) >= 30 Or 時段 = "18" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "17" And CInt(X_Min) >= 30 Or X_Hr = "18" And CInt(X_Min) < 30 Then
             X1 = "19:00:00"
-        ElseIf 時段 = "18" And CInt(分鐘) >= 30 Or 時段 = "19" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "18" And CInt(X_Min) >= 30 Or X_Hr = "19" And CInt(X_Min) < 30 Then
             X1 = "20:00:00"
-        ElseIf 時段 = "19" And CInt(分鐘) >= 30 Or 時段 = "20" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "19" And CInt(X_Min) >= 30 Or X_Hr = "20" And CInt(X_Min) < 30 Then
             X1 = "21:00:00"
-        ElseIf 時段 = "20" And CInt(分鐘) >= 30 Or 時段 = "21" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "20" And CInt(X_Min) >= 30 Or X_Hr = "21" And CInt(X_Min) < 30 Then
             X1 = "22:00:00"
-        ElseIf 時段 = "21" And CInt(分鐘) >= 30 Or 時段 = "22" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "21" And CInt(X_Min) >= 30 Or X_Hr = "22" And CInt(X_Min) < 30 Then
             X1 = "23:00:00"
-        ElseIf 時段 = "22" And CInt(分鐘) >= 30 Or 時段 = "23" And CInt(分鐘) < 30 Then
+        ElseIf X_Hr = "22" And CInt(X_Min) >= 30 Or X_Hr = "23" And CInt(X_Min) < 30 Then
             ' This branch writes "24:00:00" rather than "00:00:00", so callers that parse the
             ' result must accept hour 24.
             X1 = "24:00:00"

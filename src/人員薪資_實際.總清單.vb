@@ -75,30 +75,30 @@ Partial Public Class 人員薪資_實際
                 總清單_dgv.Rows(I).Cells(表頭(2)).Value = 對話框(6)
             End If
 
-            '清空軍人 已知 日期 
-            Dim 軍人 = New String(6) {}
-            ' no starts at 1, so slot 0 of 軍人 is never used. The non-empty punches from 第一 to 第六
-            ' are packed in order from 軍人(1) onward. Example: 第一 empty, 第二 "08:00" and 第三 "17:00"
-            ' give 軍人(1) = "08:00" and 軍人(2) = "17:00".
+            '清空時段T
+            Dim 時段T = New String(6) {}
+            ' no starts at 1, so slot 0 of 時段T is never used. The non-empty punches from 第一 to 第六
+            ' are packed in order from 時段T(1) onward. Example: 第一 empty, 第二 "08:00" and 第三 "17:00"
+            ' give 時段T(1) = "08:00" and 時段T(2) = "17:00".
             Dim no As Integer = 1
 
             For XA = 0 To 6 Step 1
-                軍人(XA) = ""
+                時段T(XA) = ""
             Next
 
-            If 總清單_dgv.Rows(I).Cells("第一").Value.ToString <> "" Then 軍人(no) = 總清單_dgv.Rows(I).Cells("第一").Value.ToString : no += 1
-            If 總清單_dgv.Rows(I).Cells("第二").Value.ToString <> "" Then 軍人(no) = 總清單_dgv.Rows(I).Cells("第二").Value.ToString : no += 1
-            If 總清單_dgv.Rows(I).Cells("第三").Value.ToString <> "" Then 軍人(no) = 總清單_dgv.Rows(I).Cells("第三").Value.ToString : no += 1
-            If 總清單_dgv.Rows(I).Cells("第四").Value.ToString <> "" Then 軍人(no) = 總清單_dgv.Rows(I).Cells("第四").Value.ToString : no += 1
-            If 總清單_dgv.Rows(I).Cells("第五").Value.ToString <> "" Then 軍人(no) = 總清單_dgv.Rows(I).Cells("第五").Value.ToString : no += 1
-            If 總清單_dgv.Rows(I).Cells("第六").Value.ToString <> "" Then 軍人(no) = 總清單_dgv.Rows(I).Cells("第六").Value.ToString : no += 1
+            If 總清單_dgv.Rows(I).Cells("第一").Value.ToString <> "" Then 時段T(no) = 總清單_dgv.Rows(I).Cells("第一").Value.ToString : no += 1
+            If 總清單_dgv.Rows(I).Cells("第二").Value.ToString <> "" Then 時段T(no) = 總清單_dgv.Rows(I).Cells("第二").Value.ToString : no += 1
+            If 總清單_dgv.Rows(I).Cells("第三").Value.ToString <> "" Then 時段T(no) = 總清單_dgv.Rows(I).Cells("第三").Value.ToString : no += 1
+            If 總清單_dgv.Rows(I).Cells("第四").Value.ToString <> "" Then 時段T(no) = 總清單_dgv.Rows(I).Cells("第四").Value.ToString : no += 1
+            If 總清單_dgv.Rows(I).Cells("第五").Value.ToString <> "" Then 時段T(no) = 總清單_dgv.Rows(I).Cells("第五").Value.ToString : no += 1
+            If 總清單_dgv.Rows(I).Cells("第六").Value.ToString <> "" Then 時段T(no) = 總清單_dgv.Rows(I).Cells("第六").Value.ToString : no += 1
 
-            時段(1) = 軍人(1)
-            時段(2) = 軍人(2)
-            時段(3) = 軍人(3)
-            時段(4) = 軍人(4)
-            時段(5) = 軍人(5)
-            時段(6) = 軍人(6)
+            時段(1) = 時段T(1)
+            時段(2) = 時段T(2)
+            時段(3) = 時段T(3)
+            時段(4) = 時段T(4)
+            時段(5) = 時段T(5)
+            時段(6) = 時段T(6)
 
             ' Each branch below fills only some of 表頭(4) to 表頭(16), so all of them are cleared
             ' first. This keeps values from the loaded data or an earlier layout out of this row.

@@ -8,68 +8,68 @@ Partial Public Class 人員薪資_沖帳
     ''' unchanged.
     ''' </summary>
     Private Sub Set_時段定點_加四小時()
-        Dim H11 As String = Microsoft.VisualBasic.Left(X1, 2)
-        Dim M11 As String = Mid(X1, 4, 2) 'Mid(字串,起始位置,取出個數)
+        Dim X_Hr As String = Microsoft.VisualBasic.Left(X1, 2)
+        Dim X_Min As String = Mid(X1, 4, 2) 'Mid(字串,起始位置,取出個數)
         ' Each branch covers the half-open span from HH:30 to the next hour's :29. This first one
         ' covers 23:30 to 00:29 and maps it to 04:00.
-        If (H11 = "23" And CInt(M11) >= 30) Or (H11 = "00" And CInt(M11) < 30) Then
+        If (X_Hr = "23" And CInt(X_Min) >= 30) Or (X_Hr = "00" And CInt(X_Min) < 30) Then
             X1 = "04:00:00"
-        ElseIf (H11 = "00" And CInt(M11) >= 30) Or (H11 = "01" And CInt(M11) < 30) Then
+        ElseIf (X_Hr = "00" And CInt(X_Min) >= 30) Or (X_Hr = "01" And CInt(X_Min) < 30) Then
             X1 = "05:00:00"
-        ElseIf (H11 = "01" And CInt(M11) >= 30) Or (H11 = "02" And CInt(M11) < 30) Then
+        ElseIf (X_Hr = "01" And CInt(X_Min) >= 30) Or (X_Hr = "02" And CInt(X_Min) < 30) Then
             X1 = "06:00:00"
-        ElseIf (H11 = "02" And CInt(M11) >= 30) Or (H11 = "03" And CInt(M11) < 30) Then
+        ElseIf (X_Hr = "02" And CInt(X_Min) >= 30) Or (X_Hr = "03" And CInt(X_Min) < 30) Then
             X1 = "07:00:00"
-        ElseIf (H11 = "03" And CInt(M11) >= 30) Or (H11 = "04" And CInt(M11) < 30) Then
+        ElseIf (X_Hr = "03" And CInt(X_Min) >= 30) Or (X_Hr = "04" And CInt(X_Min) < 30) Then
             X1 = "08:00:00"
-        ElseIf (H11 = "04" And CInt(M11) >= 30) Or (H11 = "05" And CInt(M11) < 30) Then
+        ElseIf (X_Hr = "04" And CInt(X_Min) >= 30) Or (X_Hr = "05" And CInt(X_Min) < 30) Then
             X1 = "09:00:00"
-        ElseIf (H11 = "05" And CInt(M11) >= 30) Or (H11 = "06" And CInt(M11) < 30) Then
+        ElseIf (X_Hr = "05" And CInt(X_Min) >= 30) Or (X_Hr = "06" And CInt(X_Min) < 30) Then
             X1 = "10:00:00"
-        ElseIf (H11 = "06" And CInt(M11) >= 30) Or (H11 = "07" And CInt(M11) < 30) Then
+        ElseIf (X_Hr = "06" And CInt(X_Min) >= 30) Or (X_Hr = "07" And CInt(X_Min) < 30) Then
             X1 = "11:00:00"
-        ElseIf (H11 = "07" And CInt(M11) >= 30) Or (H11 = "08" And CInt(M11) < 30) Then
+        ElseIf (X_Hr = "07" And CInt(X_Min) >= 30) Or (X_Hr = "08" And CInt(X_Min) < 30) Then
             X1 = "12:00:00"
-        ElseIf (H11 = "08" And CInt(M11) >= 30) Or (H11 = "09" And CInt(M11) < 30) Then
+        ElseIf (X_Hr = "08" And CInt(X_Min) >= 30) Or (X_Hr = "09" And CInt(X_Min) < 30) Then
             X1 = "13:00:00"
-        ElseIf (H11 = "09" And CInt(M11) >= 30) Or (H11 = "10" And CInt(M11) < 30) Then
+        ElseIf (X_Hr = "09" And CInt(X_Min) >= 30) Or (X_Hr = "10" And CInt(X_Min) < 30) Then
             X1 = "14:00:00"
-        ElseIf (H11 = "10" And CInt(M11) >= 30) Or (H11 = "11" And CInt(M11) < 30) Then
+        ElseIf (X_Hr = "10" And CInt(X_Min) >= 30) Or (X_Hr = "11" And CInt(X_Min) < 30) Then
             X1 = "15:00:00"
-        ElseIf (H11 = "11" And CInt(M11) >= 30) Or (H11 = "12" And CInt(M11) < 30) Then
+        ElseIf (X_Hr = "11" And CInt(X_Min) >= 30) Or (X_Hr = "12" And CInt(X_Min) < 30) Then
             X1 = "16:00:00"
-        ElseIf (H11 = "12" And CInt(M11) >= 30) Or (H11 = "13" And CInt(M11) < 30) Then
+        ElseIf (X_Hr = "12" And CInt(X_Min) >= 30) Or (X_Hr = "13" And CInt(X_Min) < 30) Then
             X1 = "17:00:00"
-        ElseIf (H11 = "13" And CInt(M11) >= 30) Or (H11 = "14" And CInt(M11) < 30) Then
+        ElseIf (X_Hr = "13" And CInt(X_Min) >= 30) Or (X_Hr = "14" And CInt(X_Min) < 30) Then
             X1 = "18:00:00"
-        ElseIf (H11 = "14" And CInt(M11) >= 30) Or (H11 = "15" And CInt(M11) < 30) Then
+        ElseIf (X_Hr = "14" And CInt(X_Min) >= 30) Or (X_Hr = "15" And CInt(X_Min) < 30) Then
             X1 = "19:00:00"
-        ElseIf (H11 = "15" And CInt(M11) >= 30) Or (H11 = "16" And CInt(M11) < 30) Then
+        ElseIf (X_Hr = "15" And CInt(X_Min) >= 30) Or (X_Hr = "16" And CInt(X_Min) < 30) Then
             X1 = "20:00:00"
-        ElseIf (H11 = "16" And CInt(M11) >= 30) Or (H11 = "17" And CInt(M11) < 30) Then
+        ElseIf (X_Hr = "16" And CInt(X_Min) >= 30) Or (X_Hr = "17" And CInt(X_Min) < 30) Then
             X1 = "21:00:00"
-        ElseIf (H11 = "17" And CInt(M11) >= 30) Or (H11 = "18" And CInt(M11) < 30) Then
+        ElseIf (X_Hr = "17" And CInt(X_Min) >= 30) Or (X_Hr = "18" And CInt(X_Min) < 30) Then
             X1 = "22:00:00"
-        ElseIf (H11 = "18" And CInt(M11) >= 30) Or (H11 = "19" And CInt(M11) < 30) Then
+        ElseIf (X_Hr = "18" And CInt(X_Min) >= 30) Or (X_Hr = "19" And CInt(X_Min) < 30) Then
             X1 = "23:00:00"
-        ElseIf (H11 = "19" And CInt(M11) >= 30) Or (H11 = "20" And CInt(M11) < 30) Then
+        ElseIf (X_Hr = "19" And CInt(X_Min) >= 30) Or (X_Hr = "20" And CInt(X_Min) < 30) Then
             X1 = "00:00:00"
-        ElseIf (H11 = "20" And CInt(M11) >= 30) Or (H11 = "21" And CInt(M11) < 30) Then
+        ElseIf (X_Hr = "20" And CInt(X_Min) >= 30) Or (X_Hr = "21" And CInt(X_Min) < 30) Then
             X1 = "01:00:00"
-        ElseIf (H11 = "21" And CInt(M11) >= 30) Or (H11 = "22" And CInt(M11) < 30) Then
+        ElseIf (X_Hr = "21" And CInt(X_Min) >= 30) Or (X_Hr = "22" And CInt(X_Min) < 30) Then
             X1 = "02:00:00"
-        ElseIf (H11 = "22" And CInt(M11) >= 30) Or (H11 = "23" And CInt(M11) < 30) Then
+        ElseIf (X_Hr = "22" And CInt(X_Min) >= 30) Or (X_Hr = "23" And CInt(X_Min) < 30) Then
             X1 = "03:00:00"
         End If
     End Sub
     Private Sub 時間比對()
         ' Both values must be 24-hour "HH:mm:ss", or ParseExact throws FormatException. Both parse
         ' onto the same date.
-        Dim dt5 = DateTime.ParseExact("[" & 計算(0) & "]", "[HH:mm:ss]", Nothing)
-        Dim dt6 = DateTime.ParseExact("[" & 計算(1) & "]", "[HH:mm:ss]", Nothing)
+        Dim ET1 = DateTime.ParseExact("[" & 計算(0) & "]", "[HH:mm:ss]", Nothing)
+        Dim ET2 = DateTime.ParseExact("[" & 計算(1) & "]", "[HH:mm:ss]", Nothing)
         ' Abs makes the order of the two times irrelevant. Because both sit on one date, 23:50 and
         ' 00:10 give 1420 minutes.
-        Dim INT4 As Integer = CInt(DateDiff(DateInterval.Minute, dt5, dt6))
+        Dim INT4 As Integer = CInt(DateDiff(DateInterval.Minute, ET1, ET2))
         間隔1 = Math.Abs(INT4)
     End Sub
     Private Sub 級別清單()
@@ -216,7 +216,7 @@ Partial Public Class 人員薪資_沖帳
                     清單1_dgv.Rows(清單1_dgv.SelectedCells(0).RowIndex).Cells(0).Value = 群組_cb.Text
                 End If
             ElseIf 清單1_dgv.SelectedCells(0).ColumnIndex = 11 Then
-                Dim TT1 As String = 清單1_dgv.Rows(清單1_dgv.SelectedCells(0).RowIndex).Cells(11).Value.ToString
+                Dim 狀態文本 As String = 清單1_dgv.Rows(清單1_dgv.SelectedCells(0).RowIndex).Cells(11).Value.ToString
                 ' All 3001 slots are cleared so no entries from an earlier dialog stay in the
                 ' list. Only slots 0 to 4 are then filled, and NN1 ends at 4.
                 For I As Integer = 0 To 3000
@@ -229,7 +229,7 @@ Partial Public Class 人員薪資_沖帳
                 下拉清單_2.ShowDialog()
                 ' An empty PPAA means nothing was picked, so the earlier cell value is put back.
                 If PPAA = "" Then
-                    清單1_dgv.Rows(清單1_dgv.SelectedCells(0).RowIndex).Cells(11).Value = TT1
+                    清單1_dgv.Rows(清單1_dgv.SelectedCells(0).RowIndex).Cells(11).Value = 狀態文本
                 Else
                     清單1_dgv.Rows(清單1_dgv.SelectedCells(0).RowIndex).Cells(11).Value = PPAA
                 End If
@@ -362,10 +362,10 @@ Partial Public Class 人員薪資_沖帳
         清單1_dgv.Columns(0).ReadOnly = True
     End Sub
     Private Sub 設定_bt_Click(sender As Object, e As EventArgs)
-        Dim X1 As Integer = Me.Size.Width
-        Dim Y1 As Integer = Me.Size.Height
-        Dim X2 As Integer = 視窗3_pl.Width
-        Dim Y2 As Integer = 視窗3_pl.Height
+        Dim WW As Integer = Me.Size.Width
+        Dim HH As Integer = Me.Size.Height
+        Dim WW1 As Integer = 視窗3_pl.Width
+        Dim HH1 As Integer = 視窗3_pl.Height
         首次開啟 = False
         If 視窗3_pl.Visible = False Then
             ' The settings panel only opens for "HARIAN GROUP". Any other group shows a message
@@ -373,7 +373,7 @@ Partial Public Class 人員薪資_沖帳
             If 群組1_cb.Text <> "HARIAN GROUP" Then
                 MsgBox(系統語言字典("H611-110-" & 語言), 1)
             Else
-                視窗3_pl.Location = New Point(CInt((X1 - X2) / 2), CInt((Y1 - Y2) / 2))
+                視窗3_pl.Location = New Point(CInt((WW - WW1) / 2), CInt((HH - HH1) / 2))
                 視窗3_pl.Visible = True
                 視窗3_pl.BringToFront()
                 極限設定()

@@ -12,16 +12,16 @@ Partial Public Class 人員薪資_沖帳
         Set_虛擬表()
         ' New DataSets are created on each call, so a reload never appends to the rows of the
         ' previous load.
-        Dim DataSet As New DataSet
-        Dim DataSet2 As New DataSet
+        Dim 清單1_ds As New DataSet
+        Dim 合計_ds As New DataSet
         清單1_dgv.DataSource = Nothing
-        DataSet.Clear()
+        清單1_ds.Clear()
         清單1_dgv.ColumnHeadersHeightSizeMode = Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.EnableResizing
         清單1_dgv.ColumnHeadersHeight = 45
         清單1_dgv.AllowUserToAddRows = False
         清單1_dgv.RowTemplate.Height = 35
         合計_dgv.DataSource = Nothing
-        DataSet2.Clear()
+        合計_ds.Clear()
         合計_dgv.ColumnHeadersHeightSizeMode = Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.EnableResizing
         合計_dgv.ColumnHeadersHeight = 45
         合計_dgv.AllowUserToAddRows = False
@@ -44,9 +44,9 @@ Partial Public Class 人員薪資_沖帳
         ' Every column number used below, from 0 to 50, depends on the column order this query
         ' returns. Adding or moving a column in the query shifts them all.
         SQL_人員薪資表1_1()
-        da.Fill(DataSet) : 清單1_dgv.DataSource = DataSet.Tables(0) : conn.Close()
+        da.Fill(清單1_ds) : 清單1_dgv.DataSource = 清單1_ds.Tables(0) : conn.Close()
         SQL_人員薪資表2_1()
-        da.Fill(DataSet2) : 合計_dgv.DataSource = DataSet2.Tables(0) : conn.Close()
+        da.Fill(合計_ds) : 合計_dgv.DataSource = 合計_ds.Tables(0) : conn.Close()
         ' PA25 is cleared here because it is reused later to carry the year for the summary save.
         PA25 = ""
 
