@@ -9,15 +9,15 @@ Partial Public Class 人員薪資_實際
     ''' </summary>
     Private Sub AUTO時段()
         'AUTO時段
-        Dim 星期一上_分, 星期二上_分, 星期三上_分, 星期四上_分, 星期五上_分, 星期六上_分, 星期日上_分, 此比數1, 此比數2 As Long
+        Dim 此比數1, 此比數2 As Long
         ' The 此比數 counters are locals, so each call starts them at zero; they are written to the
         ' totals row only after the loop.
-        Dim 星期一下_分, 星期二下_分, 星期三下_分, 星期四下_分, 星期五下_分, 星期六下_分, 星期日下_分, 此比數3, 此比數4, 此比數5, 此比數6, 此比數7 As Long
+        Dim 此比數3, 此比數4, 此比數5, 此比數6, 此比數7 As Long
 
         ' These are Integer, so 間隔1 / 60 is rounded to a whole hour on assignment, with halves
         ' going to the even number: 450 minutes gives 7.5 and becomes 8, and 510 minutes gives 8.5
         ' and also becomes 8.
-        Dim 時差, 時數, 時數_1, 超時_1, 超時, 時數_2 As Integer
+        Dim 時數, 時數_1, 超時_1, 超時, 時數_2 As Integer
 
         ' With no rows the loop body never runs; the totals row still gets zero slot counts, and
         ' its cells 29 to 48 are reformatted after the loop.
@@ -343,8 +343,8 @@ Partial Public Class 人員薪資_實際
             End If
 
             '更新流水號4
-            清單1_dgv.Rows(i).Cells(4).Value = 0 + (i + 1)
-            合計_dgv.Rows(0).Cells(4).Value = 0 + (i + 1)
+            清單1_dgv.Rows(i).Cells(4).Value = i + 1
+            合計_dgv.Rows(0).Cells(4).Value = i + 1
 
             合計_dgv.Rows(0).Cells(13).Value += CLng(清單1_dgv.Rows(i).Cells(13).Value.ToString)
             合計_dgv.Rows(0).Cells(29).Value += CLng(清單1_dgv.Rows(i).Cells(29).Value.ToString)

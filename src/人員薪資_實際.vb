@@ -73,11 +73,9 @@ Partial Public Class 人員薪資_實際
         ' Both times parse onto the same date.
         Dim ET1 As DateTime = DateTime.ParseExact("[" & 計算(0) & "]", "[HH:mm:ss]", Nothing)
         Dim ET2 As DateTime = DateTime.ParseExact("[" & 計算(1) & "]", "[HH:mm:ss]", Nothing)
-        Dim XX1 As Integer
         ' Taking the absolute value makes the order of 計算(0) and 計算(1) irrelevant. There is no
         ' midnight wrap, so 23:50 against 00:10 gives 1420, not 20.
-        XX1 = DateDiff(DateInterval.Minute, ET1, ET2)
-        間隔1 = Math.Abs(XX1)
+        間隔1 = Math.Abs(DateDiff(DateInterval.Minute, ET1, ET2))
     End Sub
 
     Private Sub 級別清單()
@@ -276,7 +274,6 @@ Partial Public Class 人員薪資_實際
 
     Private Sub 清單1_dgv_CellEnter(sender As Object, e As DataGridViewCellEventArgs)
 
-        Dim 若起 As Long
         For V1 As Integer = 0 To 清單1_dgv.Rows.Count - 1
             If IsDBNull(清單1_dgv.Rows(V1).Cells(12).Value) Then
             Else

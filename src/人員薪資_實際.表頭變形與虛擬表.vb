@@ -5,15 +5,14 @@ Partial Public Class 人員薪資_實際
     Inherits System.Windows.Forms.Form
 
     Private Sub 表頭變形1()
-        Dim z, i As Integer
+        Dim i As Integer
         ' Holds widths for at most 51 columns; a 52nd column throws here.
         Dim b(50) As Integer
         i = 0
         ' i follows column order, so b(i) is the width of column i.
         For Each dgvc As DataGridViewColumn In 清單1_dgv.Columns
             If dgvc.Index >= 0 Then
-                z = dgvc.Width
-                b(i) = z
+                b(i) = dgvc.Width
             End If
             ' Columns 15 to 28 and 35 to 48 sit under the header boxes.
             If i = 15 Or i = 16 Or i = 17 Or i = 18 Or i = 19 Or i = 20 Or i = 21 Or i = 22 Or i = 23 Or i = 24 Or i = 25 Or i = 26 Or i = 27 Or i = 28 Or
@@ -22,7 +21,7 @@ Partial Public Class 人員薪資_實際
             End If
             i = i + 1
         Next
-        Dim w As New Integer
+        Dim w As Integer
         ' Box 1's left edge counts only columns 0, 1, 4 and 12, plus 7 pixels. For example, grid X
         ' 10 with widths 80, 60, 50, 70 gives 10+80+60+50+70+7 = 277. Changing which columns show
         ' before column 15 shifts every box.
@@ -55,13 +54,12 @@ Partial Public Class 人員薪資_實際
         星7_bt.Size = New Size(b(27) + b(28) - 2, 星1_bt.Size.Height)
     End Sub
     Private Sub 表頭變形2()
-        Dim z, i As Integer
+        Dim i As Integer
         Dim b(50) As Integer
         i = 0
         For Each dgvc As DataGridViewColumn In 清單1_dgv.Columns
             If dgvc.Index >= 0 Then
-                z = dgvc.Width
-                b(i) = z
+                b(i) = dgvc.Width
             End If
             If i = 15 Or i = 16 Or i = 17 Or i = 18 Or i = 19 Or i = 20 Or i = 21 Or i = 22 Or i = 23 Or i = 24 Or i = 25 Or i = 26 Or i = 27 Or i = 28 Or
             i = 35 Or i = 36 Or i = 37 Or i = 38 Or i = 39 Or i = 40 Or i = 41 Or i = 42 Or i = 43 Or i = 44 Or i = 45 Or i = 46 Or i = 47 Or i = 48 Then
@@ -69,7 +67,7 @@ Partial Public Class 人員薪資_實際
             End If
             i = i + 1
         Next
-        Dim w As New Integer
+        Dim w As Integer
         ' This layout starts after columns 0, 1, 4, 13 and 29 to 34, and aligns the boxes over
         ' columns 35 to 48.
         w = 清單1_dgv.Location.X + b(0) + b(1) + b(4) + b(13) + b(29) + b(30) + b(31) + b(32) + b(33) + b(34) + 7

@@ -69,8 +69,7 @@ Partial Public Class 人員薪資_沖帳
         Dim ET2 = DateTime.ParseExact("[" & 計算(1) & "]", "[HH:mm:ss]", Nothing)
         ' Abs makes the order of the two times irrelevant. Because both sit on one date, 23:50 and
         ' 00:10 give 1420 minutes.
-        Dim INT4 As Integer = CInt(DateDiff(DateInterval.Minute, ET1, ET2))
-        間隔1 = Math.Abs(INT4)
+        間隔1 = Math.Abs(DateDiff(DateInterval.Minute, ET1, ET2))
     End Sub
     Private Sub 級別清單()
         SQL_考勤級別讀取()
@@ -168,7 +167,7 @@ Partial Public Class 人員薪資_沖帳
     End Sub
     Private Sub 人員薪資_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         年分清單()
-        年份2_cb.Text = CStr(Year(Microsoft.VisualBasic.DateAndTime.Today))
+        年份2_cb.Text = Year(Microsoft.VisualBasic.DateAndTime.Today)
         月份2_cb.SelectedIndex = Month(Microsoft.VisualBasic.DateAndTime.Today) - 1
 
         群組清單()
@@ -234,14 +233,14 @@ Partial Public Class 人員薪資_沖帳
                     清單1_dgv.Rows(清單1_dgv.SelectedCells(0).RowIndex).Cells(11).Value = PPAA
                 End If
             ElseIf 清單1_dgv.SelectedCells(0).ColumnIndex = 49 Then
-                PA30 = CStr(清單1_dgv.Rows(清單1_dgv.SelectedCells(0).RowIndex).Cells(0).Value)
-                PA31 = CStr(清單1_dgv.Rows(清單1_dgv.SelectedCells(0).RowIndex).Cells(0).Value)
-                PA32 = CStr(清單1_dgv.Rows(清單1_dgv.SelectedCells(0).RowIndex).Cells(12).Value)
-                PA33 = CStr(清單1_dgv.Rows(清單1_dgv.SelectedCells(0).RowIndex).Cells(50).Value)
+                PA30 = 清單1_dgv.Rows(清單1_dgv.SelectedCells(0).RowIndex).Cells(0).Value
+                PA31 = 清單1_dgv.Rows(清單1_dgv.SelectedCells(0).RowIndex).Cells(0).Value
+                PA32 = 清單1_dgv.Rows(清單1_dgv.SelectedCells(0).RowIndex).Cells(12).Value
+                PA33 = 清單1_dgv.Rows(清單1_dgv.SelectedCells(0).RowIndex).Cells(50).Value
                 ' The group lists are reloaded afterwards so both combos show the edited name.
                 SQL_人員薪資表_修改()
                 群組清單()
-                MsgBox(系統語言字典("H509-126-" & 語言), 1)
+                MsgBox(系統語言字典("H509-126-" & 語言), vbOKCancel)
             End If
         End If
     End Sub
@@ -371,9 +370,9 @@ Partial Public Class 人員薪資_沖帳
             ' The settings panel only opens for "HARIAN GROUP". Any other group shows a message
             ' instead.
             If 群組1_cb.Text <> "HARIAN GROUP" Then
-                MsgBox(系統語言字典("H611-110-" & 語言), 1)
+                MsgBox(系統語言字典("H611-110-" & 語言), vbOKCancel)
             Else
-                視窗3_pl.Location = New Point(CInt((WW - WW1) / 2), CInt((HH - HH1) / 2))
+                視窗3_pl.Location = New Point((WW - WW1) / 2, (HH - HH1) / 2)
                 視窗3_pl.Visible = True
                 視窗3_pl.BringToFront()
                 極限設定()

@@ -21,7 +21,6 @@ Partial Public Class 人員薪資_沖帳
         Dim RandomClass5 As New Random(RandomClass.Next)
         Dim RandomClass6 As New Random(RandomClass.Next)
         Dim RandomNumber As Integer
-        Dim k As Integer
         Dim l As Integer
         Dim c1 As Integer
         Dim c2 As Integer
@@ -40,9 +39,8 @@ Partial Public Class 人員薪資_沖帳
 ' handler leaves it.
 tmg:
         清除_bt.PerformClick()
-        ' An empty grid gives k = -1, so the loop body never runs and only AUTO時段 is called.
-        k = 清單1_dgv.Rows.Count - 1
-        For l = 0 To k Step 1
+        ' An empty grid gives no pass of the loop, so only AUTO時段 is called.
+        For l = 0 To 清單1_dgv.Rows.Count - 1 Step 1
             ' The band is chosen once per row from the percentage. A value of 0 matches no band,
             ' so no cell is filled. A fractional value above 99 and below 100 also matches no
             ' band. A boundary value goes to the higher band, so 20 uses the +25 band.
