@@ -386,9 +386,8 @@ Partial Public Class 人員薪資_沖帳
     End Sub
     ''' <summary>
     ''' With an amount of 300000, a total of 1200000, an average of 100000 and 5 days allowed, the
-    ''' ratio is 25 and the remaining days are 2. A zero total or average throws
-    ''' DivideByZeroException. A result outside a control's Minimum/Maximum throws
-    ''' ArgumentOutOfRangeException.
+    ''' ratio is 25 and the remaining days are 2. A result outside a control's Minimum/Maximum
+    ''' throws ArgumentOutOfRangeException.
     ''' </summary>
     Private Sub 沖帳金額_nud_ValueChanged(sender As Object, e As EventArgs)
         ' Both rates divide by a box that may still be zero; nothing is set until both are filled.

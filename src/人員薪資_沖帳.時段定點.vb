@@ -66,7 +66,7 @@ Partial Public Class 人員薪資_沖帳
     End Sub
 
     ''' <summary>
-    ''' Same rounding as Set_時段定点, then one hour earlier. For example, 08:40 rounds to 09:00, which
+    ''' Same rounding as Set_時段定點, then one hour earlier. For example, 08:40 rounds to 09:00, which
     ''' gives 08:00.
     ''' </summary>
     Private Sub Set_時段定點_減一小時()
@@ -126,7 +126,7 @@ Partial Public Class 人員薪資_沖帳
     End Sub
 
     ''' <summary>
-    ''' Same rounding as Set_時段定点, then one hour later. For example, 08:40 rounds to 09:00, which
+    ''' Same rounding as Set_時段定點, then one hour later. For example, 08:40 rounds to 09:00, which
     ''' gives 10:00.
     ''' </summary>
     Private Sub Set_時段定點_加一小時()
